@@ -185,10 +185,12 @@ Partial Friend Module FileIO
             Return New SafeFileHandle(New IntPtr(-1), True)
         End If
 
-        ' Opened with a FileStream so that Mono knows the handle, which the program's own
-        ' FileStream then takes over.
+        ' Opened with a FileStream so that Mono knows the handle. Neither that stream nor its
+        ' SafeFileHandle, which the stream keeps a reference on, is ever closed: the program
+        ' gets a handle of its own on the same descriptor, which closes it.
         Dim master As New FileStream("/dev/ptmx", FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         GC.SuppressFinalize(master)
+        GC.SuppressFinalize(master.SafeFileHandle)
         Dim masterFd As Int32 = master.SafeFileHandle.DangerousGetHandle().ToInt32()
         grantpt(masterFd)
         unlockpt(masterFd)
@@ -203,7 +205,7 @@ Partial Friend Module FileIO
         boardThread.IsBackground = True
         boardThread.Start(slaveFd)
 
-        Return master.SafeFileHandle
+        Return New SafeFileHandle(New IntPtr(masterFd), True)
 
     End Function
 
