@@ -105,7 +105,7 @@ Partial Friend Class DeviceManagement
                     For Each window As IntPtr In registeredWindows
                         Dim recipient As Control = Control.FromHandle(window)
                         If recipient IsNot Nothing AndAlso recipient.IsHandleCreated Then
-                            recipient.BeginInvoke(New Action(Of Control, Int32)(AddressOf SendDeviceChange), recipient, eventType)
+                            recipient.BeginInvoke(New Action(Of Control, Int32, String)(AddressOf SendDeviceChange), recipient, eventType, Board.DevicePath)
                         End If
                     Next
                 End SyncLock
@@ -113,12 +113,13 @@ Partial Friend Class DeviceManagement
         Loop
     End Sub
 
-    Private Shared Sub SendDeviceChange(ByVal recipient As Control, ByVal eventType As Int32)
+    ' Hands the window's WndProc a WM_DEVICECHANGE that names the device at devicePath.
+    Friend Shared Sub SendDeviceChange(ByVal recipient As Control, ByVal eventType As Int32, ByVal devicePath As String)
         Dim devBroadcastDeviceInterface As New DEV_BROADCAST_DEVICEINTERFACE
-        devBroadcastDeviceInterface.dbcc_size = DEV_BROADCAST_NAME_OFFSET + (Board.DevicePath.Length + 1) * 2
+        devBroadcastDeviceInterface.dbcc_size = DEV_BROADCAST_NAME_OFFSET + (devicePath.Length + 1) * 2
         devBroadcastDeviceInterface.dbcc_devicetype = DBT_DEVTYP_DEVICEINTERFACE
         Hid.HidD_GetHidGuid(devBroadcastDeviceInterface.dbcc_classguid)
-        devBroadcastDeviceInterface.dbcc_name = Board.DevicePath
+        devBroadcastDeviceInterface.dbcc_name = devicePath
 
         Dim buffer As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(devBroadcastDeviceInterface))
         Try

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports Microsoft.VisualBasic.PowerPacks
 
@@ -206,27 +205,13 @@ Public Class UsbioTests
         GiveBoard()
         OpenForm()
 
-        SendRemoval("\\?\hid#vid_046d&pid_c077#7&1f2e3d4c&0&0000#{4d1e55b2-f16f-11cf-88cb-001111000030}")
+        DeviceManagement.SendDeviceChange(form, DBT_DEVICEREMOVECOMPLETE, "\\?\hid#vid_046d&pid_c077#7&1f2e3d4c&0&0000#{4d1e55b2-f16f-11cf-88cb-001111000030}")
         Assert.Equal("Device Dectected", form.Status.Text)
         Assert.True(form.rwButton.Enabled)
 
-        SendRemoval(Board.DevicePath.ToUpperInvariant())
+        DeviceManagement.SendDeviceChange(form, DBT_DEVICEREMOVECOMPLETE, Board.DevicePath.ToUpperInvariant())
         Assert.Equal("Device Removed", form.Status.Text)
         Assert.False(form.rwButton.Enabled)
-    End Sub
-
-    Private Sub SendRemoval(ByVal devicePath As String)
-        Dim devBroadcastDeviceInterface As New DEV_BROADCAST_DEVICEINTERFACE
-        devBroadcastDeviceInterface.dbcc_size = DEV_BROADCAST_NAME_OFFSET + (devicePath.Length + 1) * 2
-        devBroadcastDeviceInterface.dbcc_devicetype = DBT_DEVTYP_DEVICEINTERFACE
-        devBroadcastDeviceInterface.dbcc_name = devicePath
-        Dim buffer As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(devBroadcastDeviceInterface))
-        Try
-            Marshal.StructureToPtr(devBroadcastDeviceInterface, buffer, False)
-            form.WindowTarget.OnMessage(Message.Create(form.Handle, WM_DEVICECHANGE, New IntPtr(DBT_DEVICEREMOVECOMPLETE), buffer))
-        Finally
-            Marshal.FreeHGlobal(buffer)
-        End Try
     End Sub
 
     ' While PORTB has focus the polls leave its text alone; once focus leaves, they show the port.
