@@ -1011,8 +1011,8 @@ Friend Class usbio
 
     ''' <summary>
     ''' One handler serves all four radio buttons. Switching a port raises CheckedChanged on both
-    ''' buttons of the pair, and each run sets the same state. The port D branch runs last, so it
-    ''' decides whether Timer2 is left running.
+    ''' buttons of the pair, and each run sets the same state. Timer2 runs while either port is an
+    ''' input: the port D branch stops it only when port B is not an input either.
     ''' </summary>
     Private Sub portbAsInp_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles portbAsInp.CheckedChanged, portdAsOut.CheckedChanged, portdAsInp.CheckedChanged, portbAsOut.CheckedChanged
         If (portbAsInp.Checked = True) Then
@@ -1055,7 +1055,7 @@ Friend Class usbio
             RD7.Enabled = False
             PORTD.ReadOnly = True
         Else
-            Timer2.Stop()
+            If (portbAsInp.Checked = False) Then Timer2.Stop()
             RD0.Enabled = True
             RD1.Enabled = True
             RD2.Enabled = True

@@ -132,6 +132,12 @@ Public Class UsbioTests
         Assert.True(WaitFor(Function() form.PORTB.Text = "81" AndAlso form.PORTD.Text = "3C"))
         AssertPortBShows(&H81)
         AssertPortDShows(&H3C)
+
+        ' Port D as output leaves port B an input, and its pins still show at the polls.
+        form.portdAsOut.Checked = True
+        GiveBoard("portb=EE")
+        Assert.True(WaitFor(Function() form.PORTB.Text = "EE"))
+        AssertPortBShows(&HEE)
     End Sub
 
     <Fact>
