@@ -147,9 +147,9 @@ Friend Class usbio
 
         Try
 
-            ' Reset so that a search which finds nothing returns False, even if the device had
-            ' been found earlier.
-            myDeviceDetected = False
+            ' Closes the stream and handle of the previous search. myDeviceDetected is reset so that
+            ' a search which finds nothing returns False, even if the device had been found earlier.
+            CloseCommunications()
 
             ' *****
             ' Put your VID and PID here.
@@ -979,7 +979,7 @@ Friend Class usbio
             fileStreamdevicedata.Close()
         End If
 
-        If (Not (hidHandle Is Nothing)) And (Not (hidHandle.IsInvalid)) Then
+        If (Not (hidHandle Is Nothing)) AndAlso (Not (hidHandle.IsInvalid)) Then
             hidHandle.Close()
         End If
 

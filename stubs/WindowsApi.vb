@@ -139,8 +139,6 @@ Partial Friend Module FileIO
     Private Const TCSANOW As Int32 = 0
     Private Const EINTR As Int32 = 4
 
-    Private openHandles As Int32
-
     <DllImport("libc", SetLastError:=True)>
     Private Function grantpt(ByVal fd As Int32) As Int32
     End Function
@@ -186,14 +184,6 @@ Partial Friend Module FileIO
 
         If lpFileName <> Board.DevicePath OrElse Not Board.PluggedIn Then
             Return New SafeFileHandle(New IntPtr(-1), True)
-        End If
-
-        ' The program opens the board anew at every poll and leaves the old handles to the
-        ' garbage collector. Pseudo-terminals are scarcer than Windows handles, so the old ones
-        ' are finalized before they run out.
-        If Interlocked.Increment(openHandles) > 64 Then
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
         End If
 
         ' Opened with a FileStream so that Mono knows the handle. Neither that stream nor its
@@ -245,7 +235,6 @@ Partial Friend Module FileIO
         Loop
 
         close(slaveFd)
-        Interlocked.Decrement(openHandles)
 
     End Sub
 

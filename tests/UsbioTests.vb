@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports Microsoft.VisualBasic.PowerPacks
 
@@ -127,6 +128,12 @@ Public Class UsbioTests
         Assert.True(WaitFor(Function() form.PORTB.Text = "5A" AndAlso form.PORTD.Text = "C3"))
         AssertPortBShows(&H5A)
         AssertPortDShows(&HC3)
+
+        ' Each poll opens the board anew, and first closes the handle of the poll before it.
+        Dim handleField As FieldInfo = GetType(usbio).GetField("hidHandle", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim earlier As SafeHandle = CType(handleField.GetValue(form), SafeHandle)
+        Assert.True(WaitFor(Function() handleField.GetValue(form) IsNot earlier))
+        Assert.True(earlier.IsClosed)
 
         GiveBoard("portb=81", "portd=3C")
         Assert.True(WaitFor(Function() form.PORTB.Text = "81" AndAlso form.PORTD.Text = "3C"))
