@@ -17,7 +17,7 @@ Friend Class usbio
     ' Declarations
     ' ****************************************************************************
 
-    Dim mydata1(65) As Byte ' data buffer to store read data
+    Dim inputReportData(65) As Byte ' data buffer to store read data
     ''' <summary>
     ''' Set by Enter in PORTB and consumed by the next output exchange.
     ''' </summary>
@@ -666,7 +666,7 @@ Friend Class usbio
 
     ''' <summary>
     ''' Completion callback for the read started in ExchangeInputAndOutputReports. It copies the
-    ''' report into mydata1 and asks the form thread to redraw.
+    ''' report into inputReportData and asks the form thread to redraw.
     ''' </summary>
     Private Sub GetInputReportData(ByVal ar As IAsyncResult)
 
@@ -695,14 +695,14 @@ Friend Class usbio
 
                 For index = 1 To UBound(inputReportBuffer)
                     ' The copy starts at index 1, so the report ID in byte 0 is never stored.
-                    ' mydata1 holds indexes 0 to 65, so this copy assumes an input report of at
+                    ' inputReportData holds indexes 0 to 65, so this copy assumes an input report of at
                     ' most 66 bytes.
-                    mydata1(index) = inputReportBuffer(index)
+                    inputReportData(index) = inputReportBuffer(index)
                     ' Byte 1 of the reply is compared with &H84, the command sent for an analog
                     ' read. Only that reply updates the voltage boxes; any other reply refreshes
-                    ' both digital ports. mydata1(1) is filled on the first pass, when index is 1,
+                    ' both digital ports. inputReportData(1) is filled on the first pass, when index is 1,
                     ' so the test sees the current reply from then on.
-                    If mydata1(1) = &H84 Then
+                    If inputReportData(1) = &H84 Then
                         'serial2usb
                         MyMarshalToForm("updateform", "")
                     Else
@@ -766,28 +766,28 @@ Friend Class usbio
                     ' scaled by 0.0048828125, which is exactly 5/1024. For example, bytes 2 and 0
                     ' give 512 counts, which shows as 2.5 Volt, and bytes 3 and &HFF give 1023
                     ' counts, which shows as 4.99512 Volt.
-                    ach0.Text = Math.Round(((mydata1(4) * 16 * 16) + mydata1(5)) * 0.0048828125, 5).ToString + "  Volt"
+                    ach0.Text = Math.Round(((inputReportData(4) * 16 * 16) + inputReportData(5)) * 0.0048828125, 5).ToString + "  Volt"
 
                     ' Channels 1 to 5 follow the same layout: channel n uses byte 4+2n as the high
                     ' byte and 5+2n as the low byte, up to bytes 14 and 15 for ach5.
-                    ach1.Text = Math.Round(((mydata1(6) * 16 * 16) + mydata1(7)) * 0.0048828125, 5).ToString + "  Volt"
-                    ach2.Text = Math.Round(((mydata1(8) * 16 * 16) + mydata1(9)) * 0.0048828125, 5).ToString + "  Volt"
-                    ach3.Text = Math.Round(((mydata1(10) * 16 * 16) + mydata1(11)) * 0.0048828125, 5).ToString + "  Volt"
-                    ach4.Text = Math.Round(((mydata1(12) * 16 * 16) + mydata1(13)) * 0.0048828125, 5).ToString + "  Volt"
-                    ach5.Text = Math.Round(((mydata1(14) * 16 * 16) + mydata1(15)) * 0.0048828125, 5).ToString + "  Volt"
+                    ach1.Text = Math.Round(((inputReportData(6) * 16 * 16) + inputReportData(7)) * 0.0048828125, 5).ToString + "  Volt"
+                    ach2.Text = Math.Round(((inputReportData(8) * 16 * 16) + inputReportData(9)) * 0.0048828125, 5).ToString + "  Volt"
+                    ach3.Text = Math.Round(((inputReportData(10) * 16 * 16) + inputReportData(11)) * 0.0048828125, 5).ToString + "  Volt"
+                    ach4.Text = Math.Round(((inputReportData(12) * 16 * 16) + inputReportData(13)) * 0.0048828125, 5).ToString + "  Volt"
+                    ach5.Text = Math.Round(((inputReportData(14) * 16 * 16) + inputReportData(15)) * 0.0048828125, 5).ToString + "  Volt"
 
                 Case "updatedigitalb"
                     ' While PORTB has focus, polling does not overwrite the text the user is
                     ' typing. The checkboxes and LEDs are still updated.
                     If clickb = False Then
-                        PORTB.Text = mydata1(2).ToString("X")
+                        PORTB.Text = inputReportData(2).ToString("X")
                     End If
 
 
                     ' Bit 0 of byte 2 drives RB0 and led0: a set bit shows red and a clear bit
                     ' shows green. Setting Checked from code does not raise Click, so this does
                     ' not start another exchange.
-                    If (mydata1(2) And 1) > 0 Then
+                    If (inputReportData(2) And 1) > 0 Then
                         RB0.Checked = True
 
                         led0.FillColor = Color.Red
@@ -796,7 +796,7 @@ Friend Class usbio
 
                         led0.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And 2) > 0 Then
+                    If (inputReportData(2) And 2) > 0 Then
                         RB1.Checked = True
 
                         led1.FillColor = Color.Red
@@ -805,7 +805,7 @@ Friend Class usbio
 
                         led1.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And 4) > 0 Then
+                    If (inputReportData(2) And 4) > 0 Then
                         RB2.Checked = True
 
                         led2.FillColor = Color.Red
@@ -814,7 +814,7 @@ Friend Class usbio
 
                         led2.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And 8) > 0 Then
+                    If (inputReportData(2) And 8) > 0 Then
                         RB3.Checked = True
 
                         led3.FillColor = Color.Red
@@ -823,7 +823,7 @@ Friend Class usbio
 
                         led3.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And &H10) > 0 Then
+                    If (inputReportData(2) And &H10) > 0 Then
                         RB4.Checked = True
 
                         led4.FillColor = Color.Red
@@ -832,7 +832,7 @@ Friend Class usbio
 
                         led4.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And &H20) > 0 Then
+                    If (inputReportData(2) And &H20) > 0 Then
                         RB5.Checked = True
 
                         led5.FillColor = Color.Red
@@ -841,7 +841,7 @@ Friend Class usbio
 
                         led5.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And &H40) > 0 Then
+                    If (inputReportData(2) And &H40) > 0 Then
                         RB6.Checked = True
 
                         led6.FillColor = Color.Red
@@ -850,7 +850,7 @@ Friend Class usbio
 
                         led6.FillColor = Color.Green
                     End If
-                    If (mydata1(2) And &H80) > 0 Then
+                    If (inputReportData(2) And &H80) > 0 Then
                         RB7.Checked = True
 
                         led7.FillColor = Color.Red
@@ -864,12 +864,12 @@ Friend Class usbio
                     ' clickd protects PORTD while it has focus, in the same way clickb protects
                     ' PORTB.
                     If clickd = False Then
-                        PORTD.Text = mydata1(3).ToString("X")
+                        PORTD.Text = inputReportData(3).ToString("X")
 
                     End If
 
                     ' Port D bits in byte 3 map to RD0 to RD7 and to led8 to led15.
-                    If (mydata1(3) And 1) > 0 Then
+                    If (inputReportData(3) And 1) > 0 Then
                         RD0.Checked = True
 
                         led8.FillColor = Color.Red
@@ -878,7 +878,7 @@ Friend Class usbio
 
                         led8.FillColor = Color.Green
                     End If
-                    If (mydata1(3) And 2) > 0 Then
+                    If (inputReportData(3) And 2) > 0 Then
                         RD1.Checked = True
 
                         led9.FillColor = Color.Red
@@ -888,7 +888,7 @@ Friend Class usbio
                         led9.FillColor = Color.Green
                     End If
 
-                    If (mydata1(3) And 4) > 0 Then
+                    If (inputReportData(3) And 4) > 0 Then
                         RD2.Checked = True
 
                         led10.FillColor = Color.Red
@@ -898,7 +898,7 @@ Friend Class usbio
                         led10.FillColor = Color.Green
                     End If
 
-                    If (mydata1(3) And 8) > 0 Then
+                    If (inputReportData(3) And 8) > 0 Then
                         RD3.Checked = True
 
                         led11.FillColor = Color.Red
@@ -907,7 +907,7 @@ Friend Class usbio
 
                         led11.FillColor = Color.Green
                     End If
-                    If (mydata1(3) And &H10) > 0 Then
+                    If (inputReportData(3) And &H10) > 0 Then
                         RD4.Checked = True
 
                         led12.FillColor = Color.Red
@@ -916,7 +916,7 @@ Friend Class usbio
 
                         led12.FillColor = Color.Green
                     End If
-                    If (mydata1(3) And &H20) > 0 Then
+                    If (inputReportData(3) And &H20) > 0 Then
                         RD5.Checked = True
                         led13.FillColor = Color.Red
                     Else
@@ -924,7 +924,7 @@ Friend Class usbio
 
                         led13.FillColor = Color.Green
                     End If
-                    If (mydata1(3) And &H40) > 0 Then
+                    If (inputReportData(3) And &H40) > 0 Then
                         RD6.Checked = True
 
                         led14.FillColor = Color.Red
@@ -933,7 +933,7 @@ Friend Class usbio
 
                         led14.FillColor = Color.Green
                     End If
-                    If (mydata1(3) And &H80) > 0 Then
+                    If (inputReportData(3) And &H80) > 0 Then
                         RD7.Checked = True
                         led15.FillColor = Color.Red
                     Else
