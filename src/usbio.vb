@@ -21,7 +21,7 @@ Friend Class usbio
     ''' <summary>
     ''' Set by Enter in PORTB and consumed by the next output exchange.
     ''' </summary>
-    Dim flagb As Boolean
+    Dim portbTextPending As Boolean
 
     Private deviceNotificationHandle As IntPtr
     Dim exclusiveAccess As Boolean
@@ -447,9 +447,9 @@ Friend Class usbio
                 ' A pending analog request from rwButton takes priority. For that one call it
                 ' replaces the port exchange, and the flag is cleared so the next call goes back
                 ' to the ports.
-                If areadpending Then
+                If analogReadPending Then
                     Call ExchangeInputAndOutputReports(&H84, 0, 0)
-                    areadpending = False
+                    analogReadPending = False
                 Else
                     ' Each port has an input/output radio pair, so exactly one of the four
                     ' direction cases below matches. Each call therefore sends exactly one
@@ -461,12 +461,12 @@ Friend Class usbio
                     End If
                     If (Not portbAsInp.Checked And Not portdAsInp.Checked) Then
                         Dim portbval, portdval As Byte
-                        ' flagb is set when Enter is pressed in PORTB. For that one exchange the
-                        ' typed hex value replaces the checkbox bits, and the flag is then
-                        ' cleared.
-                        If flagb Then
+                        ' portbTextPending is set when Enter is pressed in PORTB. For that one
+                        ' exchange the typed hex value replaces the checkbox bits, and the flag is
+                        ' then cleared.
+                        If portbTextPending Then
                             portbval = Byte.Parse(PORTB.Text, NumberStyles.AllowHexSpecifier)
-                            flagb = False
+                            portbTextPending = False
                         Else
                             ' Each checked box adds its bit weight, with RB0 as bit 0 through RB7
                             ' as bit 7. For example, RB0 and RB3 checked give 1 + 8 = 9. The sum
@@ -475,9 +475,9 @@ Friend Class usbio
                           (Convert.ToByte(RB3.Checked) * 8) + (Convert.ToByte(RB4.Checked) * &H10) + (Convert.ToByte(RB5.Checked) * &H20) + (Convert.ToByte(RB6.Checked) * &H40) + (Convert.ToByte(RB7.Checked) * &H80))
 
                         End If
-                        If flagd Then
+                        If portdTextPending Then
                             portdval = Byte.Parse(PORTD.Text, NumberStyles.AllowHexSpecifier)
-                            flagd = False
+                            portdTextPending = False
                         Else
                             portdval = Convert.ToByte(Convert.ToByte(RD0.Checked) + (Convert.ToByte(RD1.Checked) * 2) + (Convert.ToByte(RD2.Checked) * 4) + _
                             (Convert.ToByte(RD3.Checked) * 8) + (Convert.ToByte(RD4.Checked) * &H10) + (Convert.ToByte(RD5.Checked) * &H20) + (Convert.ToByte(RD6.Checked) * &H40) + (Convert.ToByte(RD7.Checked) * &H80))
@@ -489,9 +489,9 @@ Friend Class usbio
                     End If
                     If (portbAsInp.Checked And Not portdAsInp.Checked) Then
                         Dim portdval As Byte
-                        If flagd Then
+                        If portdTextPending Then
                             portdval = Byte.Parse(PORTD.Text, NumberStyles.AllowHexSpecifier)
-                            flagd = False
+                            portdTextPending = False
                         Else
                             portdval = Convert.ToByte(Convert.ToByte(RD0.Checked) + (Convert.ToByte(RD1.Checked) * 2) + (Convert.ToByte(RD2.Checked) * 4) + _
                             (Convert.ToByte(RD3.Checked) * 8) + (Convert.ToByte(RD4.Checked) * &H10) + (Convert.ToByte(RD5.Checked) * &H20) + (Convert.ToByte(RD6.Checked) * &H40) + (Convert.ToByte(RD7.Checked) * &H80))
@@ -504,9 +504,9 @@ Friend Class usbio
                     End If
                     If (Not portbAsInp.Checked And portdAsInp.Checked) Then
                         Dim portbval As Byte
-                        If flagb Then
+                        If portbTextPending Then
                             portbval = Byte.Parse(PORTB.Text, NumberStyles.AllowHexSpecifier)
-                            flagb = False
+                            portbTextPending = False
                         Else
                             portbval = Convert.ToByte(Convert.ToByte(RB0.Checked) + (Convert.ToByte(RB1.Checked) * 2) + (Convert.ToByte(RB2.Checked) * 4) + _
                           (Convert.ToByte(RB3.Checked) * 8) + (Convert.ToByte(RB4.Checked) * &H10) + (Convert.ToByte(RB5.Checked) * &H20) + (Convert.ToByte(RB6.Checked) * &H40) + (Convert.ToByte(RB7.Checked) * &H80))
@@ -1086,7 +1086,7 @@ Friend Class usbio
                 ' digits.
                 If Byte.Parse(PORTB.Text, NumberStyles.AllowHexSpecifier) < 256 Then
 
-                    flagb = True
+                    portbTextPending = True
                     ' readr sends the typed value at once instead of waiting for the next Timer2
                     ' tick.
                     readr()
@@ -1108,10 +1108,10 @@ Friend Class usbio
     Private Sub rwButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rwButton.Click
         ' Makes the next exchange send &H84 instead of the port command; ReadAndWriteToDevice
         ' clears the flag.
-        areadpending = True
+        analogReadPending = True
         readr()
     End Sub
-    Dim areadpending As Boolean = False
+    Dim analogReadPending As Boolean = False
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Runs every 3000 ms until FindTheHid finds the board and stops this timer.
@@ -1122,7 +1122,7 @@ Friend Class usbio
     Private Sub PORTD_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PORTD.GotFocus
         clickd = True
     End Sub
-    Dim flagd As Boolean = False
+    Dim portdTextPending As Boolean = False
     Private Sub PORTD_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PORTD.KeyPress
         ' Send the PORTD value to the device when Enter is pressed.
         Try
@@ -1131,7 +1131,7 @@ Friend Class usbio
 
                 If Byte.Parse(PORTD.Text, NumberStyles.AllowHexSpecifier) < 256 Then
 
-                    flagd = True
+                    portdTextPending = True
                     readr()
 
                 Else
