@@ -779,7 +779,7 @@ Friend Class usbio
                 Case "updatedigitalb"
                     ' While PORTB has focus, polling does not overwrite the text the user is
                     ' typing. The checkboxes and LEDs are still updated.
-                    If clickb = False Then
+                    If portbHasFocus = False Then
                         PORTB.Text = inputReportData(2).ToString("X")
                     End If
 
@@ -861,9 +861,9 @@ Friend Class usbio
                     End If
 
                 Case "updatedigitald"
-                    ' clickd protects PORTD while it has focus, in the same way clickb protects
-                    ' PORTB.
-                    If clickd = False Then
+                    ' portdHasFocus protects PORTD while it has focus, in the same way
+                    ' portbHasFocus protects PORTB.
+                    If portdHasFocus = False Then
                         PORTD.Text = inputReportData(3).ToString("X")
 
                     End If
@@ -1072,9 +1072,9 @@ Friend Class usbio
     ''' <summary>
     ''' True while PORTB has focus; AccessForm reads it to leave the typed text alone.
     ''' </summary>
-    Dim clickb As Boolean = False
+    Dim portbHasFocus As Boolean = False
     Private Sub PORTB_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PORTB.GotFocus
-        clickb = True
+        portbHasFocus = True
     End Sub
     Private Sub PORTB_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PORTB.KeyPress
         ' Send the PORTB value to the device when Enter is pressed.
@@ -1118,9 +1118,9 @@ Friend Class usbio
         FindTheHid()
     End Sub
 
-    Dim clickd As Boolean = False
+    Dim portdHasFocus As Boolean = False
     Private Sub PORTD_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PORTD.GotFocus
-        clickd = True
+        portdHasFocus = True
     End Sub
     Dim portdTextPending As Boolean = False
     Private Sub PORTD_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PORTD.KeyPress
@@ -1155,12 +1155,12 @@ Friend Class usbio
     End Sub
 
     Private Sub PORTB_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PORTB.LostFocus
-        clickb = False
+        portbHasFocus = False
 
     End Sub
 
     Private Sub PORTD_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PORTD.LostFocus
-        clickd = False
+        portdHasFocus = False
 
     End Sub
 
