@@ -997,7 +997,7 @@ Friend Class usbio
     ''' The full search runs on every call, so each Timer2 tick enumerates the HIDs and reopens the
     ''' device before the exchange.
     ''' </summary>
-    Private Sub readr()
+    Private Sub FindAndReadWrite()
         FindTheHid()
         ReadAndWriteToDevice()
     End Sub
@@ -1007,7 +1007,7 @@ Friend Class usbio
     ''' Input-port checkboxes are disabled, so clicks come only from output ports.
     ''' </summary>
     Private Sub RB0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB0.Click, RB7.Click, RB6.Click, RB5.Click, RB4.Click, RB3.Click, RB2.Click, RB1.Click, RD7.Click, RD6.Click, RD5.Click, RD4.Click, RD3.Click, RD2.Click, RD1.Click, RD0.Click
-        readr()
+        FindAndReadWrite()
     End Sub
 
     ''' <summary>
@@ -1087,9 +1087,9 @@ Friend Class usbio
                 If Byte.Parse(PORTB.Text, NumberStyles.AllowHexSpecifier) < 256 Then
 
                     portbTextPending = True
-                    ' readr sends the typed value at once instead of waiting for the next Timer2
-                    ' tick.
-                    readr()
+                    ' FindAndReadWrite sends the typed value at once instead of waiting for the
+                    ' next Timer2 tick.
+                    FindAndReadWrite()
                 Else
 
                     System.Windows.Forms.MessageBox.Show("PortB value Can't be Greater then 255 ")
@@ -1109,7 +1109,7 @@ Friend Class usbio
         ' Makes the next exchange send &H84 instead of the port command; ReadAndWriteToDevice
         ' clears the flag.
         analogReadPending = True
-        readr()
+        FindAndReadWrite()
     End Sub
     Dim analogReadPending As Boolean = False
 
@@ -1132,7 +1132,7 @@ Friend Class usbio
                 If Byte.Parse(PORTD.Text, NumberStyles.AllowHexSpecifier) < 256 Then
 
                     portdTextPending = True
-                    readr()
+                    FindAndReadWrite()
 
                 Else
 
@@ -1151,7 +1151,7 @@ Friend Class usbio
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         ' Runs every 500 ms while the board is present and at least one port is an input.
-        readr()
+        FindAndReadWrite()
     End Sub
 
     Private Sub PORTB_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PORTB.LostFocus
