@@ -535,7 +535,7 @@ Friend Class usbio
     ''' length of 9, command &amp;H80 and port B value 9, the report is 0, &amp;H80, 9, 0, then five
     ''' bytes of &amp;HFF. It then starts one asynchronous read, which GetInputReportData completes.
     ''' </summary>
-    Private Sub ExchangeInputAndOutputReports(ByVal command As Byte, ByVal bytec2 As Byte, ByVal bytec3 As Byte)
+    Private Sub ExchangeInputAndOutputReports(ByVal command As Byte, ByVal portbval As Byte, ByVal portdval As Byte)
 
         '   Use Report ID = 0 if the HID has only one report, else is the Report ID of the report to access
 
@@ -577,9 +577,9 @@ Friend Class usbio
                     ' This tells the device what to do with the IO pins
                     writeBuffer(1) = command
                     ' config of io pins as o/p
-                    writeBuffer(2) = bytec2
+                    writeBuffer(2) = portbval
                     'initial value of io pins
-                    writeBuffer(3) = bytec3
+                    writeBuffer(3) = portdval
 
 
                     ' Every byte past the three payload bytes is padded with &HFF, up to the
