@@ -136,8 +136,8 @@ Friend Class usbio
 
     Private Function FindTheHid() As Boolean
 
-        Dim Devicefind As Boolean
-        Dim hostPathNames(127) As String
+        Dim deviceFound As Boolean
+        Dim devicePathNames(127) As String
         Dim hidGuid As System.Guid
         Dim inputReportBuffer() As Byte = Nothing
         Dim MyVendorID As Integer
@@ -179,18 +179,18 @@ Friend Class usbio
             '
             ' Fill an array with the device path names of all attached HIDs.
             ' ****************************************************************************
-            Devicefind = MyDeviceManagement.FindDeviceFromGuid(hidGuid, hostPathNames)
+            deviceFound = MyDeviceManagement.FindDeviceFromGuid(hidGuid, devicePathNames)
 
             '
             ' If there is at least one HID, attempt to read the Vendor ID and Product ID
             ' of each device until there is a match or all devices have been examined.
             ' ****************************************************************************
-            If Devicefind Then
+            If deviceFound Then
 
                 Dim MemberIndex As Integer = 0
 
                 ' Non-matching handles are closed. The loop stops at the first match and leaves
-                ' hidHandle open on it, or ends after all 128 entries of hostPathNames.
+                ' hidHandle open on it, or ends after all 128 entries of devicePathNames.
                 Do
 
                     '	The hid.DeviceAttributes.VendorID and 
@@ -215,7 +215,7 @@ Friend Class usbio
                     '
                     ' ****************************************************************************
 
-                    hidHandle = FileIO.CreateFile(hostPathNames(MemberIndex), 0, FILE_SHARE_READ Or FILE_SHARE_WRITE, IntPtr.Zero, OPEN_EXISTING, 0, 0)
+                    hidHandle = FileIO.CreateFile(devicePathNames(MemberIndex), 0, FILE_SHARE_READ Or FILE_SHARE_WRITE, IntPtr.Zero, OPEN_EXISTING, 0, 0)
 
                     '
                     'Set the Size property of the DeviceAttributes to the number 
@@ -264,7 +264,7 @@ Friend Class usbio
                                 myDeviceDetected = True
                                 ' This path is later used to match attach and removal
                                 ' notifications and to reopen the device with read/write access.
-                                myDevicePathName = hostPathNames(MemberIndex)
+                                myDevicePathName = devicePathNames(MemberIndex)
 
                             Else
                                 ' It's not a match, so close the handle.
@@ -289,7 +289,7 @@ Friend Class usbio
                     ' ****************************************************************************
                     MemberIndex = MemberIndex + 1
 
-                Loop Until (myDeviceDetected Or (MemberIndex = hostPathNames.Length))
+                Loop Until (myDeviceDetected Or (MemberIndex = devicePathNames.Length))
 
             End If
 
