@@ -311,12 +311,10 @@ Friend Class usbio
 
                 '
 
-                Dim PrintDeviceManagement As New DeviceManagement
-
                 ' Passing Me.Handle directs the notifications for this device to this form, so
                 ' WM_DEVICECHANGE arrives in WndProc. The registration covers every HID, so it is
                 ' made once and kept by later searches.
-                If deviceNotificationHandle = IntPtr.Zero Then Result = PrintDeviceManagement.RegisterForDeviceNotifications(myDevicePathName, Me.Handle, hidGuid, deviceNotificationHandle)
+                If deviceNotificationHandle = IntPtr.Zero Then Result = MyDeviceManagement.RegisterForDeviceNotifications(myDevicePathName, Me.Handle, hidGuid, deviceNotificationHandle)
 
                 ' Get the details Capabilities
                 MyHid.Capabilities = MyHid.GetDeviceCapabilities(hidHandle)
