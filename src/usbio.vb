@@ -624,8 +624,6 @@ Friend Class usbio
                     'Create a report.  The first byte is the Report ID (0 for this report).
                     Array.Resize(readBuffer, MyHid.Capabilities.InputReportByteLength)
 
-                    Dim deviceData As IAsyncResult = Nothing
-
                     ' The flag is set before the read starts and cleared in GetInputReportData
                     ' after the report has been processed. OnDataCollect does not start another
                     ' exchange while it is set.
