@@ -27,8 +27,11 @@ Public Class UsbioTests
         File.Delete(boardFile)
     End Sub
 
+    ' Written aside and moved into place: under Mono, writing the file in place is refused with a
+    ' sharing violation whenever the board is reading it at that moment.
     Private Sub GiveBoard(ByVal ParamArray lines() As String)
-        File.WriteAllLines(boardFile, lines)
+        File.WriteAllLines(boardFile & ".new", lines)
+        If File.Exists(boardFile) Then File.Replace(boardFile & ".new", boardFile, Nothing) Else File.Move(boardFile & ".new", boardFile)
     End Sub
 
     Private Sub OpenForm()
