@@ -691,13 +691,13 @@ Friend Class usbio
 
                 For index = 1 To UBound(inputReportBuffer)
                     ' The copy starts at index 1, so the report ID in byte 0 is never stored.
-                    ' inputReportData holds indexes 0 to 65, so this copy assumes an input report of at
-                    ' most 66 bytes.
+                    ' inputReportData holds indexes 0 to 65, so this copy assumes an input
+                    ' report of at most 66 bytes.
                     inputReportData(index) = inputReportBuffer(index)
                     ' Byte 1 of the reply is compared with &H84, the command sent for an analog
                     ' read. Only that reply updates the voltage boxes; any other reply refreshes
-                    ' both digital ports. inputReportData(1) is filled on the first pass, when index is 1,
-                    ' so the test sees the current reply from then on.
+                    ' both digital ports. inputReportData(1) is filled on the first pass, when
+                    ' index is 1, so the test sees the current reply from then on.
                     If inputReportData(1) = &H84 Then
                         'serial2usb
                         MyMarshalToForm("updateform", "")
